@@ -393,6 +393,57 @@ Public Class EditAssemblyForm
 TOKEN:
     End Sub
 
+    ''' <summary>
+    ''' Sets each choice that is not blank on every checked component. The state goes first, so a
+    ''' component just resolved takes the rest. The material is set on part rows only.
+    ''' </summary>
+    Private Sub ButtonApply_Click(ByVal sender As Object, ByVal e As EventArgs)
+
+        If ListViewComponents.CheckedItems.Count = 0 Then
+            MsgBox("構成部品が選択されていません。", , "アセンブリ構成編集ツール")
+            Exit Sub
+        End If
+
+        Dim swModel As ModelDoc2 = CType(Ckit.swApplication.ActiveDoc, ModelDoc2)
+        Dim swSelMgr As SelectionMgr = swModel.SelectionManager
+
+        For Each item As ListViewItem In ListViewComponents.CheckedItems
+            swModel.Extension.SelectByID2(item.SubItems(8).Text, "COMPONENT", 0, 0, 0, False, 0, Nothing, 0)
+            Dim Component As Component2 = CType(swSelMgr.GetSelectedObject6(1, 0), Component2)
+
+            Select Case ComboBoxState.Text
+                Case "解除済み(通常)"
+                    Component.SetSuppression2(swComponentSuppressionState_e.swComponentFullyResolved)
+                Case "ライトウェイト"
+                    Component.SetSuppression2(swComponentSuppressionState_e.swComponentLightweight)
+                Case "抑制"
+                    Component.SetSuppression2(swComponentSuppressionState_e.swComponentSuppressed)
+            End Select
+
+            If ComboBoxDisplayState.Enabled Then
+                Select Case ComboBoxDisplayState.Text
+                    Case "表示"
+                        Component.Visible = 1
+                    Case "非表示"
+                        Component.Visible = 0
+                End Select
+            End If
+
+            If ComboBoxConfiguration.Enabled AndAlso ComboBoxConfiguration.Text <> "" Then
+                Component.ReferencedConfiguration = ComboBoxConfiguration.Text
+            End If
+
+            Dim part As PartDoc = TryCast(Component.GetModelDoc2, PartDoc)
+            If ComboBoxMaterial.Text <> "" AndAlso part IsNot Nothing Then
+                part.SetMaterialPropertyName2(Component.ReferencedConfiguration, TextBoxMaterialDatabase.Text, ComboBoxMaterial.Text)
+            End If
+        Next
+
+        swModel.EditRebuild3()
+        Part_Syutoku(Me)
+
+    End Sub
+
     Private Sub ButtonClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonClose.Click
         Me.Close()
     End Sub
