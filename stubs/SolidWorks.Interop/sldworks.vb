@@ -334,7 +334,7 @@ Namespace SolidWorks.Interop.sldworks
         End Function
 
         Public Function GetRootComponent3(ByVal Resolve As Boolean) As Object
-            Return New Component2(Model)
+            Return GetRootComponent()
         End Function
 
         ''' <summary>True when the named component is suppressed.</summary>
