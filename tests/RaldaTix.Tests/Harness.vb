@@ -35,12 +35,15 @@ Friend Module Harness
         Return OpenWindow(Path.Combine(CopySample(), "Top.SLDASM"))
     End Function
 
-    ''' <summary>The material database of the host's, saved as the last one chosen.</summary>
-    Function SaveHostDatabase() As String
-        Dim database As String = CType(New SldWorks().GetMaterialDatabases(), String())(0)
-        fncWriteValueString("Settings", "MaterialDialog", database, GetIniFilePath)
-        Return database
+    ''' <summary>The material database of the host's.</summary>
+    Function HostDatabase() As String
+        Return CType(New SldWorks().GetMaterialDatabases(), String())(0)
     End Function
+
+    ''' <summary>Saves the host's material database as the last one chosen.</summary>
+    Sub SaveHostDatabase()
+        fncWriteValueString("Settings", "MaterialDialog", HostDatabase(), GetIniFilePath)
+    End Sub
 
     ''' <summary>The rows' columns 0 to 6, one string a row.</summary>
     Function Rows(ByVal form As EditAssemblyForm) As String()

@@ -153,7 +153,7 @@ Public Class MaterialTests
     <Test>
     Public Sub ChosenDatabaseIsSavedAndLoadedBackAtTheNextStart()
         File.Delete(GetIniFilePath)
-        Dim database As String = CType(New SldWorks().GetMaterialDatabases(), String())(0)
+        Dim database As String = HostDatabase()
         Dim form = OpenWindow()
         Dim messages = Answering(Sub() form.ButtonMaterialDatabaseRef.PerformClick(), database)
         Assert.That(messages, [Is].Empty)
@@ -167,7 +167,7 @@ Public Class MaterialTests
     <Test>
     Public Sub ADatabaseThatIsNotTheHostsIsRefused()
         Dim other As String = Path.Combine(CopySample(), "other.sldmat")
-        File.Copy(CType(New SldWorks().GetMaterialDatabases(), String())(0), other)
+        File.Copy(HostDatabase(), other)
         File.Delete(GetIniFilePath)
         Dim form = OpenWindow()
         Dim messages = Answering(Sub() form.ButtonMaterialDatabaseRef.PerformClick(), other)
