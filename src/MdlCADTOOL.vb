@@ -38,7 +38,7 @@ Module MdlCADTOOL
 
 		bselectedTemp = Ckit.swApplication.GetUserPreferenceToggle(25)
 		Dim useLegacyMateRotation = Ckit.swApplication.GetUserPreferenceToggle(166)
-		' Both previous values are saved above and put back after the loop, so keep each change
+		' Both previous values are saved above and put back before each exit, so keep each change
 		' paired with its restore.
 		Ckit.swApplication.SetUserPreferenceToggle(25, False) 'こうしないと、先に複数選択したものをまとめて処理してしまう
 		Ckit.swApplication.SetUserPreferenceToggle(166, False)
@@ -72,6 +72,8 @@ Module MdlCADTOOL
 		i = UBound(vntComponentIteam)
 		If i < 0 Then
 			'単品の場合(部品が１つも見つからない)
+			Ckit.swApplication.SetUserPreferenceToggle(25, bselectedTemp)
+			Ckit.swApplication.SetUserPreferenceToggle(166, useLegacyMateRotation)
 			Exit Sub
 		End If
 

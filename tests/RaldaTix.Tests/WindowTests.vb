@@ -218,6 +218,16 @@ Public Class ChangeTests
         Assert.That(Answering(Sub() form.ButtonDelete.PerformClick(), "Yes").Count, [Is].EqualTo(1))
         Assert.That(Rows(form), Has.None.StartWith("Pin.SLDPRT").And.None.StartWith("Nut.SLDPRT"))
         Assert.That(form.ListViewComponents.Items.Count, [Is].EqualTo(5))
+
+        ' Deleting the last components leaves the host's preferences as they were.
+        Ckit.swApplication.SetUserPreferenceToggle(25, True)
+        Ckit.swApplication.SetUserPreferenceToggle(166, True)
+        For Each item As ListViewItem In form.ListViewComponents.Items
+            item.Checked = True
+        Next
+        Answering(Sub() form.ButtonDelete.PerformClick(), "Yes")
+        Assert.That(form.ListViewComponents.Items, [Is].Empty)
+        Assert.That(Ckit.swApplication.GetUserPreferenceToggle(25) And Ckit.swApplication.GetUserPreferenceToggle(166), [Is].True)
     End Sub
 
     <Test>
