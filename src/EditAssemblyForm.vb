@@ -486,9 +486,9 @@ TOKEN:
 
 
         ' State and display are shown only when exactly one row is checked. In that case they are
-        ' read from the row whose check changed.
+        ' read from that row.
         If intCheckedOfRowCount = 1 Then
-            ComboBoxState.Text = e.Item.SubItems(3).Text
+            ComboBoxState.Text = ListViewComponents.CheckedItems(0).SubItems(3).Text
         Else
             ComboBoxState.Text = ""
         End If
@@ -501,7 +501,7 @@ TOKEN:
             ComboBoxDisplayState.Enabled = True
 
             If intCheckedOfRowCount = 1 Then
-                ComboBoxDisplayState.Text = e.Item.SubItems(4).Text
+                ComboBoxDisplayState.Text = ListViewComponents.CheckedItems(0).SubItems(4).Text
             Else
                 ComboBoxDisplayState.Text = ""
             End If

@@ -128,6 +128,14 @@ Public Class RowTests
 
         Row(form, "Cover-1").Checked = True
         Assert.That(form.ComboBoxDisplayState.Enabled Or form.ComboBoxConfiguration.Enabled, [Is].False)
+
+        ' Once one row is left checked, its own state and display are shown.
+        Row(form, "Nut-1").Checked = False
+        Row(form, "Bracket-2").Checked = False
+        Assert.That(form.ComboBoxState.Text, [Is].EqualTo("抑制"))
+        Row(form, "Pin-1").Checked = True
+        Row(form, "Cover-1").Checked = False
+        Assert.That(form.ComboBoxDisplayState.Text, [Is].EqualTo("非表示"))
     End Sub
 
     <Test>
