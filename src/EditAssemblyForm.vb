@@ -132,7 +132,7 @@ Public Class EditAssemblyForm
             FileName = selItem.SubItems(8).Text
             Dim swMngr As SelectionMgr
             swMngr = swModel.SelectionManager
-            swModel.Extension.SelectByID2(FileName, "COMPONENT", 0, 0, 0, True, 0, Nothing, 0)
+            If Not swModel.Extension.SelectByID2(FileName, "COMPONENT", 0, 0, 0, True, 0, Nothing, 0) Then Continue For
             Dim swSelMgr As SelectionMgr = CType(swModel.SelectionManager, SelectionMgr)
             Dim swSelData As SelectData = swSelMgr.CreateSelectData
             Dim swComp As Component2 = swSelMgr.GetSelectedObject6(1, -1)
@@ -288,6 +288,7 @@ Public Class EditAssemblyForm
                     ComponentName = ListViewComponents.Items(loopCounter).SubItems(8).Text
 
                     boolstatus = swModel.Extension.SelectByID2(ComponentName, "COMPONENT", 0, 0, 0, False, 0, Nothing, 0)
+                    If boolstatus = False Then Continue For
 
                     Dim Component As Component2 = CType(swSelMgr.GetSelectedObject6(1, 0), Component2)
                     ' The component's current referenced configuration is read here so the
@@ -408,7 +409,7 @@ TOKEN:
         Dim swSelMgr As SelectionMgr = swModel.SelectionManager
 
         For Each item As ListViewItem In ListViewComponents.CheckedItems
-            swModel.Extension.SelectByID2(item.SubItems(8).Text, "COMPONENT", 0, 0, 0, False, 0, Nothing, 0)
+            If Not swModel.Extension.SelectByID2(item.SubItems(8).Text, "COMPONENT", 0, 0, 0, False, 0, Nothing, 0) Then Continue For
             Dim Component As Component2 = CType(swSelMgr.GetSelectedObject6(1, 0), Component2)
 
             Select Case ComboBoxState.Text

@@ -30,6 +30,13 @@ Friend Module Harness
         Return F_CBlist
     End Function
 
+    ''' <summary>Deletes a component in the session, as a user does in SolidWorks while the window is open.</summary>
+    Sub DeleteInSession(ByVal selectByIdString As String)
+        Dim model As ModelDoc2 = Ckit.swApplication.ActiveDoc
+        model.Extension.SelectByID2(selectByIdString, "COMPONENT", 0, 0, 0, False, 0, Nothing, 0)
+        model.EditDelete()
+    End Sub
+
     ''' <summary>Opens the window on a fresh copy of the sample.</summary>
     Function OpenWindow() As EditAssemblyForm
         Return OpenWindow(Path.Combine(CopySample(), "Top.SLDASM"))

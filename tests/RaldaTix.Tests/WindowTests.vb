@@ -110,6 +110,12 @@ Public Class RowTests
         Dim selection As SelectionMgr = CType(Ckit.swApplication.ActiveDoc, ModelDoc2).SelectionManager
         Dim selected = {1, 2, 3}.Select(Function(i) selection.GetSelectedObject6(i, -1)).Where(Function(c) c IsNot Nothing)
         Assert.That(selected.Select(Function(c) CType(c, Component2).Name), [Is].EquivalentTo({"Pin-1", "Bolt-1"}))
+
+        ' A row whose component was deleted in SolidWorks meanwhile selects nothing.
+        form.ListViewComponents.SelectedItems.Clear()
+        DeleteInSession("Pin-1@Top")
+        Row(form, "Pin-1").Selected = True
+        Assert.That(selection.GetSelectedObject6(1, -1), [Is].Null)
     End Sub
 
     <Test>
@@ -213,6 +219,12 @@ Public Class ChangeTests
         Assert.That(messages.Count, [Is].EqualTo(1))
         Assert.That(Rows(form), Has.Member("Bolt.SLDPRT|1|1|解除済み(通常)|非表示|Default|Plain Carbon Steel"))
         Assert.That(Rows(form), Has.None.StartWith("Pin.SLDPRT"))
+
+        ' A row whose component was deleted in SolidWorks meanwhile is passed over.
+        DeleteInSession("Cover-1@Top")
+        Row(form, "Cover-1").Checked = True
+        Answering(Sub() form.ButtonReplace.PerformClick(), Path.Combine(folder, "Bolt.SLDPRT"), "Yes")
+        Assert.That(Rows(form), Has.None.StartWith("Cover.SLDPRT"))
     End Sub
 
     <Test>
@@ -250,6 +262,12 @@ Public Class ChangeTests
         form.ComboBoxMaterial.Text = "6061 Alloy"
         form.ButtonApply.PerformClick()
         Assert.That(Rows(form), Has.Member("Bracket.SLDPRT|1|1|ライトウェイト|非表示|Long|6061 Alloy"))
+
+        ' A row whose component was deleted in SolidWorks meanwhile is passed over.
+        Row(form, "Bracket-1").Checked = True
+        DeleteInSession("Bracket-1@Top")
+        form.ButtonApply.PerformClick()
+        Assert.That(Rows(form), Has.None.StartWith("Bracket.SLDPRT|1|1|"))
     End Sub
 
     <Test>
