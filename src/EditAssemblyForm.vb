@@ -203,7 +203,7 @@ Public Class EditAssemblyForm
             FileMaterial.Clear()
             ComboMaterialAdd()
         Else
-            Dim classifications As XmlNodeList = materialData.SelectNodes("//classification[@name='" & ComboBoxCategory.Text & "']")
+            Dim classifications = materialData.SelectNodes("//classification").Cast(Of XmlElement).Where(Function(c) c.GetAttribute("name") = ComboBoxCategory.Text).ToList()
             If classifications.Count = 0 Then
                 Exit Sub
             Else
