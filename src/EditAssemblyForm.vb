@@ -620,7 +620,7 @@ TOKEN:
     ''' </summary>
     Private Sub GetIntersectConfigNames(ByVal components As Object, _
   ByVal referencedModelPathList As HashSet(Of String), _
-  ByVal configNameList As HashSet(Of String))
+  ByVal configNameList As HashSet(Of String), Optional ByRef seeded As Boolean = False)
 
         If referencedModelPathList.Count = 0 Then
             Return
@@ -634,7 +634,8 @@ TOKEN:
 
 
                     If configNames IsNot Nothing Then
-                        If configNameList.Count = 0 Then
+                        If Not seeded Then
+                            seeded = True
                             For Each cfgName As String In configNames
                                 configNameList.Add(cfgName)
                             Next
@@ -655,7 +656,7 @@ TOKEN:
                   (CType(component.GetModelDoc2, ModelDoc2).GetType = _
                     swDocumentTypes_e.swDocASSEMBLY) Then
                     Me.GetIntersectConfigNames(
-                      component.GetChildren, referencedModelPathList, configNameList)
+                      component.GetChildren, referencedModelPathList, configNameList, seeded)
 
                 End If
             Next
