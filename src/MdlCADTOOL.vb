@@ -434,16 +434,14 @@ SKIP:
 	''' Returns the name of the first MaterialFolder feature, or "" when the component has none.
 	''' </summary>
 	Public Function GetMaterial(ByVal swComp As Component2) As String
-		Dim modelDocName As String
-		Dim gaiasoFtr As Feature
+		Dim swFeature As Feature
 
-		gaiasoFtr = swComp.FirstFeature()
-		Do While gaiasoFtr IsNot Nothing
-			If gaiasoFtr.GetTypeName2 = "MaterialFolder" Then
-				modelDocName = gaiasoFtr.Name
-				Return modelDocName
+		swFeature = swComp.FirstFeature()
+		Do While swFeature IsNot Nothing
+			If swFeature.GetTypeName2 = "MaterialFolder" Then
+				Return swFeature.Name
 			End If
-			gaiasoFtr = gaiasoFtr.GetNextFeature()
+			swFeature = swFeature.GetNextFeature()
 		Loop
 
 		Return ""
