@@ -127,22 +127,20 @@ Module MdlCADTOOL
 			RetSuppression = X.GetSuppression
 			Select Case RetSuppression
 
-				Case CType(swComponentSuppressionState_e.swComponentFullyLightweight, Long)
+				Case swComponentSuppressionState_e.swComponentFullyLightweight
 					wkName2 = "完全にライトウェイト"
-				Case CType(swComponentSuppressionState_e.swComponentLightweight, Long)
+				Case swComponentSuppressionState_e.swComponentLightweight
 					wkName2 = "ライトウェイト"
-				Case CType(swComponentSuppressionState_e.swComponentSuppressed, Long)
+				Case swComponentSuppressionState_e.swComponentSuppressed
 					wkName2 = "抑制"
-				Case CType(swComponentSuppressionState_e.swComponentFullyResolved, Long)
+				Case swComponentSuppressionState_e.swComponentFullyResolved
 					wkName2 = "解除済み(通常)"
-				Case CType(swComponentSuppressionState_e.swComponentResolved, Long)
+				Case swComponentSuppressionState_e.swComponentResolved
 					wkName2 = "解除済み(通常)"
 			End Select
 
 			If X.Visible = 1 Then
-				' GetSuppression2 returning 0 means suppressed, so the row shows as visible but
-				' suppressed.
-				If X.GetSuppression2() = 0 Then
+				If X.GetSuppression2() = swComponentSuppressionState_e.swComponentSuppressed Then
 					wkName3 = "表示(抑制中)"
 				Else
 					wkName3 = "表示"
@@ -169,7 +167,7 @@ Module MdlCADTOOL
 			If UCase(Right$(FileName, 7)) = ".SLDASM" Then
 				' Only resolved sub-assemblies are expanded, so lightweight or suppressed ones
 				' appear as a single row.
-				If RetSuppression = CType(swComponentSuppressionState_e.swComponentFullyResolved, Integer) Or RetSuppression = CType(swComponentSuppressionState_e.swComponentResolved, Integer) Then
+				If RetSuppression = swComponentSuppressionState_e.swComponentFullyResolved Or RetSuppression = swComponentSuppressionState_e.swComponentResolved Then
 					Call Part_SyutokuSub(X, j, 2, sform2, X.GetSelectByIDString)
 				End If
 			End If
@@ -286,20 +284,20 @@ Module MdlCADTOOL
 			RetSuppression = X.GetSuppression
 			Select Case RetSuppression
 
-				Case CType(swComponentSuppressionState_e.swComponentFullyLightweight, Long)
+				Case swComponentSuppressionState_e.swComponentFullyLightweight
 					wkName2 = "完全にライトウェイト"
-				Case CType(swComponentSuppressionState_e.swComponentLightweight, Long)
+				Case swComponentSuppressionState_e.swComponentLightweight
 					wkName2 = "ライトウェイト"
-				Case CType(swComponentSuppressionState_e.swComponentSuppressed, Long)
+				Case swComponentSuppressionState_e.swComponentSuppressed
 					wkName2 = "抑制"
-				Case CType(swComponentSuppressionState_e.swComponentFullyResolved, Long)
+				Case swComponentSuppressionState_e.swComponentFullyResolved
 					wkName2 = "解除済み(通常)"
-				Case CType(swComponentSuppressionState_e.swComponentResolved, Long)
+				Case swComponentSuppressionState_e.swComponentResolved
 					wkName2 = "解除済み(通常)"
 			End Select
 
 			If X.Visible = 1 Then
-				If X.GetSuppression2() = 0 Then
+				If X.GetSuppression2() = swComponentSuppressionState_e.swComponentSuppressed Then
 					wkName3 = "表示(抑制中)"
 				
 				Else
@@ -324,7 +322,7 @@ Module MdlCADTOOL
 			End If
 
 			If UCase(Right$(FileName, 7)) = ".SLDASM" Then
-				If RetSuppression = CType(swComponentSuppressionState_e.swComponentFullyResolved, Integer) Or RetSuppression = CType(swComponentSuppressionState_e.swComponentResolved, Integer) Then
+				If RetSuppression = swComponentSuppressionState_e.swComponentFullyResolved Or RetSuppression = swComponentSuppressionState_e.swComponentResolved Then
 					Call Part_SyutokuSub(X, ii, Level + 1, sform2, selectByIdString)
 				End If
 			End If
@@ -364,7 +362,7 @@ Module MdlCADTOOL
 
 
 			If selectedComponent.Visible Then
-				If selectedComponent.GetSuppression2() = 0 Then
+				If selectedComponent.GetSuppression2() = swComponentSuppressionState_e.swComponentSuppressed Then
 					sform2.ListViewComponents.Items(i).SubItems(4).Text = "表示(抑制中)"
 				Else
 					sform2.ListViewComponents.Items(i).SubItems(4).Text = "表示"
