@@ -27,9 +27,9 @@ Module MdlCADTOOL
 
 	Public Sub Part_Syutoku(ByVal sform2 As EditAssemblyForm)
 		Dim i As Integer, j As Integer, vntComponentIteam As Object, vntChildComp As Object = Nothing
-		Dim wkName1 As String, wkName2 As String, wkName3 As String, wkItemNo As String, wkMaterial As String
+		Dim wkInstance As String, wkState As String, wkDisplay As String, wkConfiguration As String, wkMaterial As String
 		Dim FileName As String, DraName As String, wkName As String, Path As String, length As Integer
-		Dim flag As Boolean, bselectedTemp As Boolean, ss As Component2, RetSuppression As Long
+		Dim flag As Boolean, bselectedTemp As Boolean, swRootComp As Component2, RetSuppression As Long
 
 		' Errors are skipped, so execution still reaches the restore of both toggles at the end.
 		On Error Resume Next
@@ -65,9 +65,9 @@ Module MdlCADTOOL
 		LevelPart(0) = Path
 
 		swConfig = swModel.GetActiveConfiguration
-		ss = swConfig.GetRootComponent
+		swRootComp = swConfig.GetRootComponent
 
-		vntComponentIteam = ss.GetChildren
+		vntComponentIteam = swRootComp.GetChildren
 
 		i = UBound(vntComponentIteam)
 		If i < 0 Then
@@ -121,42 +121,41 @@ Module MdlCADTOOL
 			'ここから呼び出し順設定
 			length = InStrRev(X.Name, "-")
 			' "Bracket-2" gives "2", and a name without "-" is kept whole.
-			wkName1 = Right(X.Name, Len(X.Name) - length) '製品名から品名を取り出す
-			wkName3 = X.Name
-			wkName2 = ""
+			wkInstance = Right(X.Name, Len(X.Name) - length)
+			wkState = ""
 			RetSuppression = X.GetSuppression
 			Select Case RetSuppression
 
 				Case swComponentSuppressionState_e.swComponentFullyLightweight
-					wkName2 = "完全にライトウェイト"
+					wkState = "完全にライトウェイト"
 				Case swComponentSuppressionState_e.swComponentLightweight
-					wkName2 = "ライトウェイト"
+					wkState = "ライトウェイト"
 				Case swComponentSuppressionState_e.swComponentSuppressed
-					wkName2 = "抑制"
+					wkState = "抑制"
 				Case swComponentSuppressionState_e.swComponentFullyResolved
-					wkName2 = "解除済み(通常)"
+					wkState = "解除済み(通常)"
 				Case swComponentSuppressionState_e.swComponentResolved
-					wkName2 = "解除済み(通常)"
+					wkState = "解除済み(通常)"
 			End Select
 
 			If X.Visible = 1 Then
 				If X.GetSuppression2() = swComponentSuppressionState_e.swComponentSuppressed Then
-					wkName3 = "表示(抑制中)"
+					wkDisplay = "表示(抑制中)"
 				Else
-					wkName3 = "表示"
+					wkDisplay = "表示"
 				End If
 			Else
-				wkName3 = "非表示"
+				wkDisplay = "非表示"
 			End If
 
 
-			wkItemNo = X.ReferencedConfiguration
+			wkConfiguration = X.ReferencedConfiguration
 
 			wkMaterial = GetMaterial(X)
 
 			' subHyouji reads these columns by index (1 level, 4 visibility, 7 name, 8 select
 			' path), so their order must stay fixed.
-			Dim rowComponents As String() = New String() {FileName, "1", wkName1, wkName2, wkName3, wkItemNo, wkMaterial, X.Name, X.GetSelectByIDString, X.GetPathName}
+			Dim rowComponents As String() = New String() {FileName, "1", wkInstance, wkState, wkDisplay, wkConfiguration, wkMaterial, X.Name, X.GetSelectByIDString, X.GetPathName}
 			' The filter only hides the row, and the recursion below still runs, so children of a
 			' hidden sub-assembly can still be listed.
 			Dim display As Boolean = If(sform2.RadioButtonFilterByComponentName.Checked, IsVisibleInRow(sform2, X), IsVisibleInRow(sform2, wkMaterial))
@@ -221,7 +220,7 @@ Module MdlCADTOOL
 	Public Sub Part_SyutokuSub(ByVal swComp2 As Component2, ByVal ii As Integer, ByVal Level As _
 	 Integer, ByVal sform2 As EditAssemblyForm, ByVal selectByIdStringHistory As String)
 		Dim i As Integer, j As Integer, vntComponentIteam As Object, vntChildComp As Object = Nothing
-		Dim wkName1 As String, wkName2 As String, wkName3 As String, wkItemNo As String, wkMaterial As String
+		Dim wkInstance As String, wkState As String, wkDisplay As String, wkConfiguration As String, wkMaterial As String
 		Dim FileName As String, DraName As String, wkName As String, length As Integer
 		Dim flag As Boolean, RetSuppression As Long
 		Dim swConfig As Configuration, ConfigName As String
@@ -278,44 +277,43 @@ Module MdlCADTOOL
 			End If
 			'ここから呼び出し順設定
 			length = InStrRev(X.Name, "-")
-			wkName1 = Right(X.Name, Len(X.Name) - length) '製品名から品名を取り出す
-			wkName3 = X.Name
-			wkName2 = ""
+			wkInstance = Right(X.Name, Len(X.Name) - length)
+			wkState = ""
 			RetSuppression = X.GetSuppression
 			Select Case RetSuppression
 
 				Case swComponentSuppressionState_e.swComponentFullyLightweight
-					wkName2 = "完全にライトウェイト"
+					wkState = "完全にライトウェイト"
 				Case swComponentSuppressionState_e.swComponentLightweight
-					wkName2 = "ライトウェイト"
+					wkState = "ライトウェイト"
 				Case swComponentSuppressionState_e.swComponentSuppressed
-					wkName2 = "抑制"
+					wkState = "抑制"
 				Case swComponentSuppressionState_e.swComponentFullyResolved
-					wkName2 = "解除済み(通常)"
+					wkState = "解除済み(通常)"
 				Case swComponentSuppressionState_e.swComponentResolved
-					wkName2 = "解除済み(通常)"
+					wkState = "解除済み(通常)"
 			End Select
 
 			If X.Visible = 1 Then
 				If X.GetSuppression2() = swComponentSuppressionState_e.swComponentSuppressed Then
-					wkName3 = "表示(抑制中)"
+					wkDisplay = "表示(抑制中)"
 				
 				Else
-					wkName3 = "表示"
+					wkDisplay = "表示"
 				End If
 			Else
-				wkName3 = "非表示"
+				wkDisplay = "非表示"
 			End If
 
 
-			wkItemNo = X.ReferencedConfiguration
+			wkConfiguration = X.ReferencedConfiguration
 
 			wkMaterial = GetMaterial(X)
 
 			' Each level appends its own ID after "/", which gives the full path from the top
 			' assembly. subHyouji selects deeper rows by this path.
 			Dim selectByIdString As String = selectByIdStringHistory & "/" & X.GetSelectByIDString
-			Dim rowComponents As String() = New String() {FileName, Level, wkName1, wkName2, wkName3, wkItemNo, wkMaterial, X.Name, selectByIdString, X.GetPathName}
+			Dim rowComponents As String() = New String() {FileName, Level, wkInstance, wkState, wkDisplay, wkConfiguration, wkMaterial, X.Name, selectByIdString, X.GetPathName}
 			Dim display As Boolean = If(sform2.RadioButtonFilterByComponentName.Checked, IsVisibleInRow(sform2, X), IsVisibleInRow(sform2, wkMaterial))
 			If display Then
 				sform2.ListViewComponents.Items.Add(New ListViewItem(rowComponents))
