@@ -558,21 +558,21 @@ TOKEN:
             ComboBoxConfiguration.Enabled = True
         End If
 
-        Dim ConfigNames As HashSet(Of String) = New HashSet(Of String)()
-
         Dim referencedModelPathList As HashSet(Of String) = New HashSet(Of String)()
+
+        Dim referencedConfigNames As HashSet(Of String) = New HashSet(Of String)()
 
         For Each listViewItem As ListViewItem In Me.ListViewComponents.Items
 
             If listViewItem.Checked Then
-                referencedModelPathList.Add(listViewItem.SubItems(5).Text)
-                ConfigNames.Add(listViewItem.SubItems(9).Text)
+                referencedConfigNames.Add(listViewItem.SubItems(5).Text)
+                referencedModelPathList.Add(listViewItem.SubItems(9).Text)
 
             End If
 
         Next
 
-        If ConfigNames.Count = 0 Then
+        If referencedModelPathList.Count = 0 Then
             ComboBoxConfiguration.SelectedIndex = -1
 
         Else
@@ -583,7 +583,7 @@ TOKEN:
 
             Dim list As HashSet(Of String) = New HashSet(Of String)()
 
-            GetIntersectConfigNames(model.GetComponents(False), ConfigNames, list)
+            GetIntersectConfigNames(model.GetComponents(False), referencedModelPathList, list)
 
             ComboBoxConfiguration.Items.Clear()
 
@@ -601,8 +601,8 @@ TOKEN:
 
                 ' With several common names, a value is preselected only when all checked rows
                 ' share one column 5 value.
-                If referencedModelPathList.Count = 1 Then
-                    Me.ComboBoxConfiguration.Text = referencedModelPathList.FirstOrDefault
+                If referencedConfigNames.Count = 1 Then
+                    Me.ComboBoxConfiguration.Text = referencedConfigNames.FirstOrDefault
                 Else
                     Me.ComboBoxConfiguration.Text = ""
 
