@@ -675,7 +675,7 @@ TOKEN:
     Private Sub EditAssemblyForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         CheckResult = True
         Dim ProcessCheck As Integer = 1
-        ProcessCheck = ProcessStop("SLDWORKS")
+        ProcessCheck = ProcessCount("SLDWORKS")
         If ProcessCheck > 1 Or ProcessCheck <= 0 Then
             MessageBox.Show("このﾏｼﾝで複数 SolidWorksｾｸｼｮﾝが起動されています。" & vbCrLf & "SolidWorksｾｸｼｮﾝを確認してください。", "アセンブリ構成編集ツール", _
             MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -771,10 +771,10 @@ TOKEN:
 
     End Sub
     ''' <summary>
-    ''' Returns the number of running processes whose name equals ProcessName. It stops nothing.
-    ''' Processes that fail during enumeration are not counted.
+    ''' Returns the number of running processes whose name equals ProcessName. Processes that
+    ''' fail during enumeration are not counted.
     ''' </summary>
-    Function ProcessStop(ByVal ProcessName As String) As Integer
+    Function ProcessCount(ByVal ProcessName As String) As Integer
         ' 引数で指定された名前のプロセスの数を返す
         Dim i As Integer = 0
         Dim p As Process
@@ -788,6 +788,6 @@ TOKEN:
             Catch
             End Try
         Next
-        ProcessStop = i
+        ProcessCount = i
     End Function
 End Class
