@@ -167,7 +167,7 @@ Public Class EditAssemblyForm
                 '材料データベースのパスを表示
                 Me.TextBoxMaterialDatabase.Text = fileDialog.FileName
 
-                fncWriteValueString("Settings", "MaterialDialog", TextBoxMaterialDatabase.Text, GetIniFilePath)
+                fncWriteValueString(INI_SECTION_SETTINGS, INI_KEY_LAST_MATERIAL_DIALOG_PATH, TextBoxMaterialDatabase.Text, GetIniFilePath)
 
                 If File.Exists(TextBoxMaterialDatabase.Text) = True Then
                     materialData.Load(TextBoxMaterialDatabase.Text)
@@ -688,7 +688,7 @@ TOKEN:
         ' A missing database file is skipped without a message. A file that fails to load or parse
         ' shows an ini message, but the form still opens.
         Try
-            Dim MaterialDialog As String = fncSysIniRead("Settings", "MaterialDialog", GetIniFilePath, "")
+            Dim MaterialDialog As String = fncSysIniRead(INI_SECTION_SETTINGS, INI_KEY_LAST_MATERIAL_DIALOG_PATH, GetIniFilePath, "")
 
             If File.Exists(MaterialDialog) = True Then
                 TextBoxMaterialDatabase.Text = MaterialDialog

@@ -49,7 +49,7 @@ Friend Module Harness
 
     ''' <summary>Saves the host's material database as the last one chosen.</summary>
     Sub SaveHostDatabase()
-        fncWriteValueString("Settings", "MaterialDialog", HostDatabase(), GetIniFilePath)
+        fncWriteValueString(INI_SECTION_SETTINGS, INI_KEY_LAST_MATERIAL_DIALOG_PATH, HostDatabase(), GetIniFilePath)
     End Sub
 
     ''' <summary>The rows' columns 0 to 6, one string a row.</summary>
