@@ -126,13 +126,11 @@ Public Class EditAssemblyForm
     Private Sub ListViewComponents_ItemSelectionChanged(ByVal sender As Object, ByVal e As ListViewItemSelectionChangedEventArgs) Handles ListViewComponents.ItemSelectionChanged
         '構成部品クリック時
         '選択した構成部品を3Dモデル側で選択
-        Dim FileName As String
+        Dim ComponentName As String
         swModel.ClearSelection()
         For Each selItem As ListViewItem In ListViewComponents.SelectedItems
-            FileName = selItem.SubItems(8).Text
-            Dim swMngr As SelectionMgr
-            swMngr = swModel.SelectionManager
-            If Not swModel.Extension.SelectByID2(FileName, "COMPONENT", 0, 0, 0, True, 0, Nothing, 0) Then Continue For
+            ComponentName = selItem.SubItems(8).Text
+            If Not swModel.Extension.SelectByID2(ComponentName, "COMPONENT", 0, 0, 0, True, 0, Nothing, 0) Then Continue For
             Dim swSelMgr As SelectionMgr = CType(swModel.SelectionManager, SelectionMgr)
             Dim swSelData As SelectData = swSelMgr.CreateSelectData
             Dim swComp As Component2 = swSelMgr.GetSelectedObject6(1, -1)
@@ -457,14 +455,11 @@ TOKEN:
 
         Dim intCheckedOfRowCount As Integer = 0
         Dim isSuppressionState As Boolean = False
-        Dim value As String = ComboBoxMaterial.Text
 
         SelectMaterial = New HashSet(Of String)()
-        Dim components As HashSet(Of String) = New HashSet(Of String)()
         For Each listViewItem As ListViewItem In Me.ListViewComponents.Items
 
             If listViewItem.Checked Then
-                components.Add(listViewItem.SubItems(6).Text)
                 intCheckedOfRowCount += 1
                 If listViewItem.SubItems(3).Text = "抑制" Then
                     isSuppressionState = True
