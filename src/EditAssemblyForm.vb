@@ -151,15 +151,15 @@ Public Class EditAssemblyForm
 
         If fileDialog.ShowDialog() = DialogResult.OK Then
 
-            Dim Materials = False
+            Dim isListed = False
 
             For i As Integer = 0 To UBound(materialArr)
                 If materialArr(i).ToString.ToUpper = fileDialog.FileName.ToUpper Then
-                    Materials = True
+                    isListed = True
                     Exit For
                 End If
             Next
-            If Materials = False Then
+            If isListed = False Then
                 MessageBox.Show("この材料ライブラリは選択できません", "アセンブリ構成編集ツール")
             Else
                 '材料データベースのパスを表示
@@ -332,7 +332,7 @@ Public Class EditAssemblyForm
         Dim Dresult As Object
         Dim Boolstatus As Boolean
 
-        Dim iRetVal As Integer
+        Dim totalFiles As Integer
         Dim i As Integer
         Dim asmMaterialName As String
         Dim QRet As Boolean = True
@@ -345,7 +345,7 @@ Public Class EditAssemblyForm
 
         Dim swSelMgr As SelectionMgr = swModel.SelectionManager
 
-        iRetVal = ListViewComponents.Items.Count
+        totalFiles = ListViewComponents.Items.Count
         i = 0
 
         If ListViewComponents.CheckedItems.Count = 0 Then
@@ -355,7 +355,7 @@ Public Class EditAssemblyForm
         End If
 
 
-        For i = 0 To iRetVal - 1
+        For i = 0 To totalFiles - 1
 
             Dim nFileLevel As Integer = Int(ListViewComponents.Items(i).SubItems(1).Text)
             If UCase(VB.Strings.Right(ListViewComponents.Items(i).Text, 7)) = ".SLDASM" Then
