@@ -379,10 +379,10 @@ Module MdlCADTOOL
 	''' no matching feature are left out of vntComp2.
 	''' </summary>
 	Private Sub subSetJun(ByVal sldDoc2 As ModelDoc2, ByRef vntComp As Object, ByRef vntComp2 As Object, ByRef idx As Integer)
-		Dim wk As Short, swFeature As Feature, wk2 As Short, w As Short, w2 As String
+		Dim matchCount As Short, swFeature As Feature, childIndex As Short, slashPosition As Short, childName As String
 		Dim feat_typ As String
 		swFeature = sldDoc2.FirstFeature
-		wk = 0
+		matchCount = 0
 		feat_typ = swFeature.GetTypeName2
 		' When the first feature is itself of type Reference, no walk happens and vntComp2 is left
 		' as passed in.
@@ -396,25 +396,25 @@ Module MdlCADTOOL
 					GoTo SKIP
 				End If
 
-				For wk2 = 0 To idx
+				For childIndex = 0 To idx
 					' For example "SubA-1/Part-2" compares as "Part-2", and a name with no "/"
 					' compares whole.
-					w = InStrRev(vntComp(wk2).name, "/")
-					If w = 0 Then
-						w2 = vntComp(wk2).name
+					slashPosition = InStrRev(vntComp(childIndex).name, "/")
+					If slashPosition = 0 Then
+						childName = vntComp(childIndex).name
 					Else
-						w2 = Right$(vntComp(wk2).name, Len(vntComp(wk2).name) - w)
+						childName = Right$(vntComp(childIndex).name, Len(vntComp(childIndex).name) - slashPosition)
 					End If
-					If w2 = swFeature.Name Then
+					If childName = swFeature.Name Then
 						' The first match creates the array and each later match grows it by one,
 						' keeping feature order.
-						If wk = 0 Then
+						If matchCount = 0 Then
 							ReDim vntComp2(0)
 						Else
-							ReDim Preserve vntComp2(wk)
+							ReDim Preserve vntComp2(matchCount)
 						End If
-						vntComp2(wk) = vntComp(wk2)
-						wk = wk + 1
+						vntComp2(matchCount) = vntComp(childIndex)
+						matchCount = matchCount + 1
 						GoTo SKIP
 					End If
 				Next
