@@ -475,11 +475,9 @@ SKIP:
 
 	End Function
 
-	Public Function fncWriteValueString(ByVal garSection As String, ByVal garKey As String, ByVal garValue As String, ByVal garFileName As String) As Integer
+	Public Function fncWriteValueString(ByVal strSection As String, ByVal strKey As String, ByVal strValue As String, ByVal strFileName As String) As Integer
 		'文字列へのポインタのデータを書き込む例
-		Dim iRtn As Integer
-		iRtn = WritePrivateProfileString(garSection, garKey, garValue, garFileName)
-		Return iRtn
+		Return WritePrivateProfileString(strSection, strKey, strValue, strFileName)
 	End Function
 
 End Module
